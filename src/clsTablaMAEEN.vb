@@ -1,0 +1,6 @@
+''' <summary>
+''' The entities table, MAEEN.
+''' </summary>
+Public Class clsTablaMAEEN
+    Inherits clsTabla
+End Class
