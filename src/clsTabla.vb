@@ -20,7 +20,6 @@ Public Class clsTabla
                 If TieneFilas Then Tabla.Load(Lector)
                 Lector.Close()
                 Datos = Tabla
-                Posicion = 0
                 If TieneFilas Then Return Tabla.Rows.Count
                 Return Lector.RecordsAffected
             End Using
