@@ -1,6 +1,7 @@
 ' Stand-in for Microsoft SQL Server, which can't be had on these machines. It listens on
 ' 127.0.0.1, answers SqlClient over TDS 7.4 (no TLS, no RPC, no parameters; any login is accepted)
 ' and hands the SQL of each batch, one statement at a time, to SQLite (Microsoft.Data.Sqlite).
+' Of SET it serves only XACT_ABORT ON/OFF.
 ' Start: dotnet run --project stubs/SqlServer -- [port] [database file]
 Module Program
     Private RutaBase As String
@@ -8,6 +9,8 @@ Module Program
     Private ReadOnly Intercalacion As Byte() = {&H9, &H4, &HD0, 0, &H34}
     Private Const DONE_MORE As Integer = &H1, DONE_ERROR As Integer = &H2, DONE_COUNT As Integer = &H10
     Private ReadOnly InicioSentencia As String() = {"SELECT", "UPDATE", "DELETE", "INSERT", "BEGIN", "COMMIT", "ROLLBACK"}
+    ' SET XACT_ABORT of the connection that this thread serves.
+    <ThreadStatic> Private AbortarLote As Boolean
 
     Sub Main(args As String())
         Dim Puerto As Integer = If(args.Length > 0, Integer.Parse(args(0)), 8058)
@@ -127,7 +130,7 @@ Module Program
         W.Write(Filas)
     End Sub
 
-    Private Sub Fallo(W As BinaryWriter, Mensaje As String)
+    Private Sub Fallo(W As BinaryWriter, Mensaje As String, Optional Estado As Integer = 0)
         Const Servidor As String = "SqlServer"
         W.Write(CByte(&HAA))
         W.Write(CUShort(4 + 1 + 1 + 2 + Mensaje.Length * 2 + 1 + Servidor.Length * 2 + 1 + 4))
@@ -139,7 +142,7 @@ Module Program
         BVarChar(W, Servidor)
         BVarChar(W, "")
         W.Write(1)
-        Done(W, DONE_ERROR, 0, 0)
+        Done(W, Estado Or DONE_ERROR, 0, 0)
     End Sub
 
     ''' <summary>
@@ -171,8 +174,9 @@ Module Program
     End Function
 
     ''' <summary>
-    ''' Runs the statements of a batch in order. A statement that fails ends the batch with an
-    ''' error, and an open transaction is rolled back.
+    ''' Runs the statements of a batch in order. As in SQL Server, a statement that fails sends its
+    ''' error and the batch goes on, unless XACT_ABORT is ON: then an open transaction is rolled back
+    ''' and the batch ends.
     ''' </summary>
     Private Function EjecutarLote(Base As SqliteConnection, Sql As String) As Byte()
         Return Respuesta(Sub(W)
@@ -182,6 +186,10 @@ Module Program
                                  Try
                                      EjecutarSentencia(Base, Sentencias(i), W, If(i < Sentencias.Count - 1, DONE_MORE, 0))
                                  Catch ex As SqliteException
+                                     If Not AbortarLote Then
+                                         Fallo(W, ex.Message, If(i < Sentencias.Count - 1, DONE_MORE, 0))
+                                         Continue For
+                                     End If
                                      Try
                                          Using Deshacer As SqliteCommand = Base.CreateCommand()
                                              Deshacer.CommandText = "ROLLBACK"
@@ -242,6 +250,12 @@ Module Program
     ''' </summary>
     Private Sub EjecutarSentencia(Base As SqliteConnection, Sentencia As String, W As BinaryWriter, Estado As Integer)
         Dim Palabra As String = Regex.Match(Sentencia, "\w+").Value.ToUpperInvariant()
+        Dim Opcion As Match = Regex.Match(Sentencia, "^\s*SET\s+XACT_ABORT\s+(ON|OFF)\s*$", RegexOptions.IgnoreCase)
+        If Opcion.Success Then
+            AbortarLote = Opcion.Groups(1).Value.ToUpperInvariant() = "ON"
+            Done(W, Estado, 0, 0)
+            Return
+        End If
         Using Comando As SqliteCommand = Base.CreateCommand()
             Dim Top As Match = Regex.Match(Sentencia, "^\s*SELECT\s+TOP\s*\(?\s*(\d+)\s*\)?", RegexOptions.IgnoreCase)
             Comando.CommandText = If(Top.Success, "SELECT " & Sentencia.Substring(Top.Length) & " LIMIT " & Top.Groups(1).Value, Sentencia)
