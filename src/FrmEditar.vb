@@ -66,14 +66,14 @@ Public Class FrmEditar
 
     Private Sub TxtCodigo_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles TxtCodigo.Validating
         ' Cancelling keeps focus in the box until a code is typed.
-        If TxtCodigo.Text = "" Then
+        If TxtCodigo.Text.Trim = "" Then
             e.Cancel = True
             MsgBox("El código no puede estar en blanco", vbCritical)
             Exit Sub
         End If
         ' NoExiste is only set when the code differs from the original. Its value decides whether
         ' the old master rows are renamed or deleted on save.
-        If TxtCodigo.Text <> Codigo Then
+        If TxtCodigo.Text.Trim <> Codigo Then
             Dim Entidad As New clsTablaMAEEN
             Entidad.ConnectionString = sConexion
             With Entidad
@@ -100,9 +100,9 @@ Public Class FrmEditar
 
     Private Sub CambiarEntidad()
         Me.Cursor = Cursors.WaitCursor
-        ' Any change to the code takes the rename path. The other text boxes are used only when
-        ' the code is unchanged.
-        If Codigo <> TxtCodigo.Text Then
+        ' Any change to the code, spaces around it aside, takes the rename path. The other text
+        ' boxes are used only when the code is unchanged.
+        If Codigo <> TxtCodigo.Text.Trim Then
             Dim resp As MsgBoxResult = MsgBox("Seguro de querer cambiar el Código de esta entidad?", vbQuestion Or vbYesNo)
             ' The cursor must be reset here because this exit skips the reset at the end.
             If resp = vbNo Then
@@ -110,7 +110,7 @@ Public Class FrmEditar
                 Exit Sub
             End If
             Dim Sql As String
-            Sql = "BEGIN TRANSACTION "
+            Sql = "SET XACT_ABORT ON BEGIN TRANSACTION "
             ' When the new code is free, the master rows keep their data under the new code.
             ' Otherwise the old master rows are removed and the existing entity is kept.
             If NoExiste = True Then
@@ -144,7 +144,8 @@ Public Class FrmEditar
             Sql = Sql & "UPDATE CACTFI   SET ENDOADQ='" & Escapar(TxtCodigo.Text.Trim) & "' WHERE ENDOADQ='" & Escapar(Codigo) & "' "
             Sql = Sql & "UPDATE TABCODAL SET KOEN='" & Escapar(TxtCodigo.Text.Trim) & "'    WHERE KOEN   ='" & Escapar(Codigo) & "' "
             Sql = Sql & "UPDATE CDOCCOE  SET ENDO='" & Escapar(TxtCodigo.Text.Trim) & "'    WHERE ENDO   ='" & Escapar(Codigo) & "' "
-            ' All statements go in one batch inside a single transaction.
+            ' All statements go in one batch inside a single transaction. With XACT_ABORT ON, a
+            ' statement that fails rolls the whole transaction back and ends the batch.
             Sql = Sql & "COMMIT TRANSACTION "
             Dim EntidadCon As New clsTablaMAEEN
             EntidadCon.ConnectionString = sConexion

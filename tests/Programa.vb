@@ -71,8 +71,12 @@ Public Class Programa
     Private Sub Reloj_Tick(sender As Object, e As EventArgs) Handles Reloj.Tick
         Dim Ultima As Form = Application.OpenForms(Application.OpenForms.Count - 1)
         If Pasos.Count = 0 OrElse Ultima Is UltimaAtendida Then
-            ' A window that no step expects is closed after a while, so that a failing test ends.
-            If Ultima IsNot Principal AndAlso Now > UltimoPaso.AddSeconds(20) Then Ultima.DialogResult = DialogResult.Cancel
+            ' A window that no step expects is closed after a while, and kept in Mensajes, so that a
+            ' failing test ends.
+            If Ultima IsNot Principal AndAlso Now > UltimoPaso.AddSeconds(20) AndAlso Ultima.DialogResult = DialogResult.None Then
+                Mensajes.Add("Sin respuesta: " & Ultima.GetType().Name)
+                Ultima.DialogResult = DialogResult.Cancel
+            End If
             Return
         End If
         If Ultima.Name <> Pasos.Peek().Key AndAlso Ultima.GetType().Name <> Pasos.Peek().Key Then Return

@@ -25,7 +25,8 @@ Public Class PruebasEditar
                                                  E.TxtRut.Text = "11111111-K"
                                                  E.TxtGiro.Text = "LIBRERIA"
                                                  E.TxtDireccion.Text = "AV. LIBERTADOR 99"
-                                                 If Vistos.Count = 1 Then E.BtnGuardar.PerformClick() Else E.BtnCerrar.PerformClick()
+                                                 ' A space after the code leaves the code as it is.
+                                                 If Vistos.Count = 1 Then CambiarCodigo(E, E.Codigo & " ") Else E.BtnCerrar.PerformClick()
                                              End Sub
             P.Cuando("FrmEditar", Editar)
             P.DobleClic(0)
@@ -33,6 +34,7 @@ Public Class PruebasEditar
             P.DobleClic(1)
             Assert.Equal({"Editar Entidad|10000001|COMERCIAL ANDES LTDA|11111111-1|VENTA DE ARTÍCULOS DE OFICINA|AV. LIBERTADOR 1234|Creado Por: JPM - JUAN PEREZ MORALES         El Día: " & New Date(2024, 3, 15, 10, 30, 0) & "|Tiene Movimiento: SI",
                           "Editar Entidad|10000002|FERRETERÍA EL SOL|22222222-2|FERRETERIA|CALLE NUEVA 55|Creado Por: |Tiene Movimiento: NO"}, Vistos)
+            Assert.Empty(P.Mensajes)
             Assert.Equal("COMERCIAL ANDES SPA,FERRETERÍA EL SOL,Distribuidora Norte", P.Grilla("NOKOEN"))
             Assert.Equal("11111111-K,22222222-2,33333333-3", P.Grilla("RTEN"))
             Assert.Equal("10000001|C|11111111-K|COMERCIAL ANDES SPA|LIBRERIA|AV. LIBERTADOR 99,10000002|P|22222222-2|FERRETERÍA EL SOL|FERRETERIA|CALLE NUEVA 55",
@@ -91,10 +93,28 @@ Public Class PruebasEditar
     End Sub
 
     <Fact>
+    Public Sub Un_cambio_de_codigo_que_falla_en_una_tabla_no_cambia_ninguna()
+        Using P As New Programa
+            P.Valor("CREATE UNIQUE INDEX KOENUNICO ON MAEENCON (KOEN)")
+            P.Valor("INSERT INTO MAEENCON VALUES ('10000002')")
+            P.Principal.TxtCodigo.Text = "10000001"
+            P.Cuando("FrmEditar", Sub(f) CambiarCodigo(CType(f, FrmEditar), "10000002"))
+            P.Responder(DialogResult.OK)
+            P.Responder(DialogResult.Yes)
+            P.Cuando("FrmEditar", Sub(f) CType(f, FrmEditar).BtnCerrar.PerformClick())
+            P.DobleClic(0)
+            Assert.Equal(0, P.Pendientes)
+            Assert.Equal("1|10000001,2|10000002", P.Valor("SELECT IDMAEEN, KOEN FROM MAEEN WHERE KOEN IN ('10000001', '10000002') ORDER BY IDMAEEN"))
+            Assert.Equal("10000001", P.Valor("SELECT KOEN FROM MAEENPRO"))
+            Assert.Equal("10000001|10000001", P.Valor("SELECT ENDO, ENDOFI FROM MAEEDO"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Un_codigo_en_blanco_se_rechaza()
         Using P As New Programa
             P.Principal.TxtCodigo.Text = "10000001"
-            P.Cuando("FrmEditar", Sub(f) CambiarCodigo(CType(f, FrmEditar), ""))
+            P.Cuando("FrmEditar", Sub(f) CambiarCodigo(CType(f, FrmEditar), " "))
             P.Responder(DialogResult.OK)
             P.Cuando("FrmEditar", Sub(f)
                                       Dim E As FrmEditar = CType(f, FrmEditar)
