@@ -10,6 +10,7 @@ Public Class Form1
     ''' </summary>
     Private Sub Form1_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Do Until Cargado
+            Application.DoEvents()
         Loop
     End Sub
 
@@ -19,6 +20,7 @@ Public Class Form1
 
     Private Sub Filtrar()
         Do Until Cargado
+            Application.DoEvents()
         Loop
 
         DataGridView1.Rows.Clear()
@@ -101,8 +103,9 @@ Public Class Form1
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         ' This also runs when DoWork throws before setting Cargado, so every wait on Cargado still
-        ' ends if the query fails.
+        ' ends if the query fails. The user is told, and the rows read before stay.
         Cargado = True
+        If e.Error IsNot Nothing Then MsgBox(e.Error.Message, vbCritical)
     End Sub
 
     Private Sub TxtCodigo_TextChanged(sender As System.Object, e As System.EventArgs) Handles TxtCodigo.TextChanged
@@ -267,7 +270,11 @@ Public Class Form1
 
     Private Sub CmdRecargar_Click(sender As System.Object, e As System.EventArgs) Handles CmdRecargar.Click
         ' Cargado is cleared before the worker starts so that Filtrar below waits for the new load
-        ' instead of reading the previous table.
+        ' instead of reading the previous table. A load still running must end first, as the worker
+        ' runs one at a time.
+        Do While BackgroundWorker1.IsBusy
+            Application.DoEvents()
+        Loop
         Cargado = False
         DataGridView1.Rows.Clear()
         BackgroundWorker1.RunWorkerAsync()

@@ -57,4 +57,26 @@ Public Class PruebasForm1
             Assert.Equal("TRANSPORTES SUR SPA,INVERSIONES MAR", P.Grilla("NOKOEN"))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub Refrescar_espera_la_carga_en_curso_y_una_carga_que_falla_avisa_sin_colgarse()
+        Using P As New Programa
+            P.Principal.CBCodigo.Checked = True
+            ' Refrescar, then closing, while the start's load is still running
+            Module1.Cargado = False
+            Programa.Llamar(P.Principal, "OnLoad", EventArgs.Empty)
+            P.Principal.CmdRecargar.PerformClick()
+            Assert.Equal("1234567,123456789", P.Grilla("KOEN"))
+            P.Valor("DROP TABLE MAEEN")
+            P.Responder(DialogResult.OK)
+            P.Principal.CmdRecargar.PerformClick()
+            Assert.Equal("1234567,123456789", P.Grilla("KOEN"))
+            P.Responder(DialogResult.OK)
+            Module1.Cargado = False
+            Programa.Llamar(P.Principal, "OnLoad", EventArgs.Empty)
+            P.Principal.Close()
+            Assert.Equal(2, P.Mensajes.Count)
+            Assert.All(P.Mensajes, Sub(m) Assert.Contains("no such table: MAEEN", m))
+        End Using
+    End Sub
 End Class
