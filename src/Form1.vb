@@ -123,9 +123,9 @@ Public Class Form1
             Application.DoEvents()
         Loop
 
-        ' Prefix match. For example, "10" finds "10000001". Quotes are doubled so a ' typed by the
-        ' user stays inside the filter literal.
-        Dim FilasSel As DataRow() = Entidades.Datos.Select("KOEN LIKE '" & TxtCodigo.Text.Trim.Replace("'", "''") & "%'")
+        ' Prefix match. For example, "10" finds "10000001". Brackets, * and % typed by the user are
+        ' bracketed and quotes doubled, so they stay plain characters inside the filter literal.
+        Dim FilasSel As DataRow() = Entidades.Datos.Select("KOEN LIKE '" & Regex.Replace(TxtCodigo.Text.Trim, "[\[\]*%]", "[$0]").Replace("'", "''") & "%'")
 
         DataGridView1.Rows.Clear()
 
@@ -157,7 +157,7 @@ Public Class Form1
             Application.DoEvents()
         Loop
 
-        Dim FilasSel As DataRow() = Entidades.Datos.Select("NOKOEN LIKE '%" & TxtNombre.Text.Trim.Replace("'", "''") & "%'")
+        Dim FilasSel As DataRow() = Entidades.Datos.Select("NOKOEN LIKE '%" & Regex.Replace(TxtNombre.Text.Trim, "[\[\]*%]", "[$0]").Replace("'", "''") & "%'")
 
         DataGridView1.Rows.Clear()
 
@@ -193,7 +193,7 @@ Public Class Form1
             Application.DoEvents()
         Loop
 
-        Dim FilasSel As DataRow() = Entidades.Datos.Select("GIEN LIKE '%" & TxtGiro.Text.Trim.Replace("'", "''") & "%'")
+        Dim FilasSel As DataRow() = Entidades.Datos.Select("GIEN LIKE '%" & Regex.Replace(TxtGiro.Text.Trim, "[\[\]*%]", "[$0]").Replace("'", "''") & "%'")
 
         DataGridView1.Rows.Clear()
         ' Cambiado is reset here because the Enter handler set it to True just before calling.
