@@ -108,6 +108,14 @@ Public Class Form1
         If e.Error IsNot Nothing Then MsgBox(e.Error.Message, vbCritical)
     End Sub
 
+    ''' <summary>
+    ''' Brackets, * and % typed by the user are bracketed and quotes doubled, so they stay plain
+    ''' characters inside a LIKE literal of a row filter, e.g. 50% becomes 50[%].
+    ''' </summary>
+    Private Function Literal(ByVal Texto As String) As String
+        Return Regex.Replace(Texto, "[\[\]*%]", "[$0]").Replace("'", "''")
+    End Function
+
     Private Sub TxtCodigo_TextChanged(sender As System.Object, e As System.EventArgs) Handles TxtCodigo.TextChanged
         FiltrarCodigo()
     End Sub
@@ -123,9 +131,8 @@ Public Class Form1
             Application.DoEvents()
         Loop
 
-        ' Prefix match. For example, "10" finds "10000001". Brackets, * and % typed by the user are
-        ' bracketed and quotes doubled, so they stay plain characters inside the filter literal.
-        Dim FilasSel As DataRow() = Entidades.Datos.Select("KOEN LIKE '" & Regex.Replace(TxtCodigo.Text.Trim, "[\[\]*%]", "[$0]").Replace("'", "''") & "%'")
+        ' Prefix match. For example, "10" finds "10000001".
+        Dim FilasSel As DataRow() = Entidades.Datos.Select("KOEN LIKE '" & Literal(TxtCodigo.Text.Trim) & "%'")
 
         DataGridView1.Rows.Clear()
 
@@ -157,7 +164,7 @@ Public Class Form1
             Application.DoEvents()
         Loop
 
-        Dim FilasSel As DataRow() = Entidades.Datos.Select("NOKOEN LIKE '%" & Regex.Replace(TxtNombre.Text.Trim, "[\[\]*%]", "[$0]").Replace("'", "''") & "%'")
+        Dim FilasSel As DataRow() = Entidades.Datos.Select("NOKOEN LIKE '%" & Literal(TxtNombre.Text.Trim) & "%'")
 
         DataGridView1.Rows.Clear()
 
@@ -193,7 +200,7 @@ Public Class Form1
             Application.DoEvents()
         Loop
 
-        Dim FilasSel As DataRow() = Entidades.Datos.Select("GIEN LIKE '%" & Regex.Replace(TxtGiro.Text.Trim, "[\[\]*%]", "[$0]").Replace("'", "''") & "%'")
+        Dim FilasSel As DataRow() = Entidades.Datos.Select("GIEN LIKE '%" & Literal(TxtGiro.Text.Trim) & "%'")
 
         DataGridView1.Rows.Clear()
         ' Cambiado is reset here because the Enter handler set it to True just before calling.
