@@ -62,11 +62,12 @@ Public Class PruebasForm1
     Public Sub Refrescar_espera_la_carga_en_curso_y_una_carga_que_falla_avisa_sin_colgarse()
         Using P As New Programa
             P.Principal.CBCodigo.Checked = True
-            ' Refrescar, then closing, while the start's load is still running
+            ' Refrescar while the start's load is still running
             Module1.Cargado = False
             Programa.Llamar(P.Principal, "OnLoad", EventArgs.Empty)
             P.Principal.CmdRecargar.PerformClick()
             Assert.Equal("1234567,123456789", P.Grilla("KOEN"))
+            ' Refrescar when the load fails, then closing while a failing load runs
             P.Valor("DROP TABLE MAEEN")
             P.Responder(DialogResult.OK)
             P.Principal.CmdRecargar.PerformClick()

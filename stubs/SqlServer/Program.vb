@@ -183,11 +183,12 @@ Module Program
                              Dim Sentencias As List(Of String) = Separar(Sql)
                              If Sentencias.Count = 0 Then Done(W, 0, 0, 0)
                              For i As Integer = 0 To Sentencias.Count - 1
+                                 Dim Estado As Integer = If(i < Sentencias.Count - 1, DONE_MORE, 0)
                                  Try
-                                     EjecutarSentencia(Base, Sentencias(i), W, If(i < Sentencias.Count - 1, DONE_MORE, 0))
+                                     EjecutarSentencia(Base, Sentencias(i), W, Estado)
                                  Catch ex As SqliteException
                                      If Not AbortarLote Then
-                                         Fallo(W, ex.Message, If(i < Sentencias.Count - 1, DONE_MORE, 0))
+                                         Fallo(W, ex.Message, Estado)
                                          Continue For
                                      End If
                                      Try
