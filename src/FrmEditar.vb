@@ -150,7 +150,7 @@ Public Class FrmEditar
             Dim EntidadCon As New clsTablaMAEEN
             EntidadCon.ConnectionString = sConexion
             With EntidadCon
-                Dim encontrados As Integer = .EjecutaQry(Sql)
+                .EjecutaQry(Sql)
             End With
         Else
             '-- Simplemente cambio la descripción
@@ -159,7 +159,7 @@ Public Class FrmEditar
             Dim Entidad As New clsTablaMAEEN
             Entidad.ConnectionString = sConexion
             With Entidad
-                Dim encontrados As Integer = .EjecutaQry(Sql)
+                .EjecutaQry(Sql)
             End With
         End If
         Me.Cursor = Cursors.Default
