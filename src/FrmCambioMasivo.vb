@@ -16,7 +16,7 @@ Public Class FrmCambioMasivo
     ''' Doubles single quotes so user text stays inside the quoted SQL literal, e.g. O'Brien becomes
     ''' O''Brien.
     ''' </summary>
-    Private Function Sql(ByVal texto As String) As String
+    Private Function Escapar(ByVal texto As String) As String
         Return Replace(texto, "'", "''")
     End Function
 
@@ -34,29 +34,29 @@ Public Class FrmCambioMasivo
                     ' replace "Avenida" turns "Av Sur Av" into "Avenida Sur Avenida". An empty
                     ' find text gives LIKE '%%', which matches every non-null row.
                     If CBCoincidir.Checked Then
-                        Resultado = Actualizar.EjecutaQry("UPDATE MAEEN SET NOKOEN=REPLACE(NOKOEN,'" & Sql(TxtBuscar.Text) & "','" & Sql(TxtCambiar.Text) & "') WHERE NOKOEN LIKE '%" & Sql(TxtBuscar.Text) & "%'")
+                        Resultado = Actualizar.EjecutaQry("UPDATE MAEEN SET NOKOEN=REPLACE(NOKOEN,'" & Escapar(TxtBuscar.Text) & "','" & Escapar(TxtCambiar.Text) & "') WHERE NOKOEN LIKE '%" & Escapar(TxtBuscar.Text) & "%'")
                     Else
                         ' Whole-value mode only touches rows equal to the find text, so REPLACE
                         ' swaps the entire value.
-                        Resultado = Actualizar.EjecutaQry("UPDATE MAEEN SET NOKOEN=REPLACE(NOKOEN,'" & Sql(TxtBuscar.Text) & "','" & Sql(TxtCambiar.Text) & "') WHERE NOKOEN = '" & Sql(TxtBuscar.Text) & "'")
+                        Resultado = Actualizar.EjecutaQry("UPDATE MAEEN SET NOKOEN=REPLACE(NOKOEN,'" & Escapar(TxtBuscar.Text) & "','" & Escapar(TxtCambiar.Text) & "') WHERE NOKOEN = '" & Escapar(TxtBuscar.Text) & "'")
                     End If
                 End If
             Case 1 'Giro Comercial
                 Dim respuesta As DialogResult = MsgBox("Está seguro de querer hacer este cambio?, no podrá deshacerse", MsgBoxStyle.OkCancel)
                 If respuesta = DialogResult.OK Then
                     If CBCoincidir.Checked Then
-                        Resultado = Actualizar.EjecutaQry("UPDATE MAEEN SET GIEN=REPLACE(GIEN,'" & Sql(TxtBuscar.Text) & "','" & Sql(TxtCambiar.Text) & "') WHERE GIEN LIKE '%" & Sql(TxtBuscar.Text) & "%'")
+                        Resultado = Actualizar.EjecutaQry("UPDATE MAEEN SET GIEN=REPLACE(GIEN,'" & Escapar(TxtBuscar.Text) & "','" & Escapar(TxtCambiar.Text) & "') WHERE GIEN LIKE '%" & Escapar(TxtBuscar.Text) & "%'")
                     Else
-                        Resultado = Actualizar.EjecutaQry("UPDATE MAEEN SET GIEN=REPLACE(GIEN,'" & Sql(TxtBuscar.Text) & "','" & Sql(TxtCambiar.Text) & "') WHERE GIEN = '" & Sql(TxtBuscar.Text) & "'")
+                        Resultado = Actualizar.EjecutaQry("UPDATE MAEEN SET GIEN=REPLACE(GIEN,'" & Escapar(TxtBuscar.Text) & "','" & Escapar(TxtCambiar.Text) & "') WHERE GIEN = '" & Escapar(TxtBuscar.Text) & "'")
                     End If
                 End If
             Case 2 'Dirección
                 Dim respuesta As DialogResult = MsgBox("Está seguro de querer hacer este cambio?, no podrá deshacerse", MsgBoxStyle.OkCancel)
                 If respuesta = DialogResult.OK Then
                     If CBCoincidir.Checked Then
-                        Resultado = Actualizar.EjecutaQry("UPDATE MAEEN SET DIEN=REPLACE(DIEN,'" & Sql(TxtBuscar.Text) & "','" & Sql(TxtCambiar.Text) & "') WHERE DIEN LIKE '%" & Sql(TxtBuscar.Text) & "%'")
+                        Resultado = Actualizar.EjecutaQry("UPDATE MAEEN SET DIEN=REPLACE(DIEN,'" & Escapar(TxtBuscar.Text) & "','" & Escapar(TxtCambiar.Text) & "') WHERE DIEN LIKE '%" & Escapar(TxtBuscar.Text) & "%'")
                     Else
-                        Resultado = Actualizar.EjecutaQry("UPDATE MAEEN SET DIEN=REPLACE(DIEN,'" & Sql(TxtBuscar.Text) & "','" & Sql(TxtCambiar.Text) & "') WHERE DIEN = '" & Sql(TxtBuscar.Text) & "'")
+                        Resultado = Actualizar.EjecutaQry("UPDATE MAEEN SET DIEN=REPLACE(DIEN,'" & Escapar(TxtBuscar.Text) & "','" & Escapar(TxtCambiar.Text) & "') WHERE DIEN = '" & Escapar(TxtBuscar.Text) & "'")
                     End If
                 End If
             Case Else
