@@ -28,8 +28,8 @@ Public Class FrmCambioMasivo
         ' reordering those items changes which column gets updated.
         Select Case CmbCampo.SelectedIndex
             Case 0 'Nombre
-                Dim respuesta As DialogResult = MsgBox("Está seguro de querer hacer este cambio?, no podrá deshacerse", MsgBoxStyle.OkCancel)
-                If respuesta = DialogResult.OK Then
+                Dim respuesta As MsgBoxResult = MsgBox("Está seguro de querer hacer este cambio?, no podrá deshacerse", MsgBoxStyle.OkCancel)
+                If respuesta = MsgBoxResult.Ok Then
                     ' Partial mode rewrites every occurrence inside matching rows: find "Av",
                     ' replace "Avenida" turns "Av Sur Av" into "Avenida Sur Avenida". An empty
                     ' find text gives LIKE '%%', which matches every non-null row.
@@ -42,8 +42,8 @@ Public Class FrmCambioMasivo
                     End If
                 End If
             Case 1 'Giro Comercial
-                Dim respuesta As DialogResult = MsgBox("Está seguro de querer hacer este cambio?, no podrá deshacerse", MsgBoxStyle.OkCancel)
-                If respuesta = DialogResult.OK Then
+                Dim respuesta As MsgBoxResult = MsgBox("Está seguro de querer hacer este cambio?, no podrá deshacerse", MsgBoxStyle.OkCancel)
+                If respuesta = MsgBoxResult.Ok Then
                     If CBCoincidir.Checked Then
                         Resultado = Actualizar.EjecutaQry("UPDATE MAEEN SET GIEN=REPLACE(GIEN,'" & Escapar(TxtBuscar.Text) & "','" & Escapar(TxtCambiar.Text) & "') WHERE GIEN LIKE '%" & Escapar(TxtBuscar.Text) & "%'")
                     Else
@@ -51,8 +51,8 @@ Public Class FrmCambioMasivo
                     End If
                 End If
             Case 2 'Dirección
-                Dim respuesta As DialogResult = MsgBox("Está seguro de querer hacer este cambio?, no podrá deshacerse", MsgBoxStyle.OkCancel)
-                If respuesta = DialogResult.OK Then
+                Dim respuesta As MsgBoxResult = MsgBox("Está seguro de querer hacer este cambio?, no podrá deshacerse", MsgBoxStyle.OkCancel)
+                If respuesta = MsgBoxResult.Ok Then
                     If CBCoincidir.Checked Then
                         Resultado = Actualizar.EjecutaQry("UPDATE MAEEN SET DIEN=REPLACE(DIEN,'" & Escapar(TxtBuscar.Text) & "','" & Escapar(TxtCambiar.Text) & "') WHERE DIEN LIKE '%" & Escapar(TxtBuscar.Text) & "%'")
                     Else
