@@ -240,7 +240,7 @@ Public Class Form1
 
             ' The creator is taken from an action-log row whose ACCION contains both this code and
             ' "Creac". With no match, the label shows an empty creator.
-            TbTabFu.EjecutaQry("SELECT TOP 1 KOFU,FECHA FROM TABACTUS WHERE ACCION LIKE '%" & Replace(CStr(.Cells("KOEN").Value), "'", "''") & "%' AND ACCION LIKE '%Creac%'")
+            TbTabFu.EjecutaQry("SELECT TOP 1 KOFU,FECHA FROM TABACTUS WHERE ACCION LIKE '%" & Replace(.Cells("KOEN").Value, "'", "''") & "%' AND ACCION LIKE '%Creac%'")
             If TbTabFu.Count > 0 Then
                 Dim Creador As String = TbTabFu.Datos.Rows(0).Item("KOFU")
                 Dim FechaCreacion As Date = TbTabFu.Datos.Rows(0).Item("FECHA")
@@ -255,7 +255,7 @@ Public Class Form1
 
             Dim tbMovimiento As New clsTablaMAEEDO With {.ConnectionString = Module1.sConexion}
             ' Any MAEEDO row with ENDO equal to this code marks the entity as having movements.
-            Dim NumRegs = tbMovimiento.EjecutaQry("SELECT IDMAEEDO FROM MAEEDO WHERE ENDO = '" & Replace(CStr(.Cells("KOEN").Value), "'", "''") & "'")
+            Dim NumRegs = tbMovimiento.EjecutaQry("SELECT IDMAEEDO FROM MAEEDO WHERE ENDO = '" & Replace(.Cells("KOEN").Value, "'", "''") & "'")
             If NumRegs = 0 Then
                 FrmEditar.TieneMovimiento = False
             Else
